@@ -7,9 +7,13 @@ Public Class Form1
         For Each clsProcess As Process In Process.GetProcesses()
             ' This is a case-sensitive prefix match, so any process whose name begins with the
             ' given text counts as running.
-            If clsProcess.ProcessName.StartsWith(name) Then
-                Return True
-            End If
+            Try
+                If clsProcess.ProcessName.StartsWith(name) Then
+                    Return True
+                End If
+            Catch ex As InvalidOperationException
+                ' The process ended after GetProcesses listed it, so it no longer runs.
+            End Try
         Next
         Return False
     End Function
