@@ -211,11 +211,11 @@ Public Class Form1
     End Sub
 
     Private Sub btnOP2_Click(sender As System.Object, e As System.EventArgs) Handles btnOP2.Click
-        Process.Start("explorer.exe", My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)
+        Process.Start("explorer.exe", Chr(34) & My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS & Chr(34))
     End Sub
 
     Private Sub btnOP1_Click(sender As System.Object, e As System.EventArgs) Handles btnOP1.Click
-        Process.Start("explorer.exe", My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString())
+        Process.Start("explorer.exe", Chr(34) & My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & Chr(34))
     End Sub
 
     Private Sub delexSDS_Click(sender As System.Object, e As System.EventArgs) Handles delexSDS.Click
