@@ -35,11 +35,17 @@ Public Class Form1Tests
         Directory.Delete(Path.GetDirectoryName(root), True)
     End Sub
 
-    Private Function Start() As Form1
+    Private Sub Start()
         form = New Form1()
         form.Show()
-        Return form
-    End Function
+    End Sub
+
+    Private Sub StartOnCity()
+        Start()
+        form.cmbSDSFolder.SelectedItem = "sds"
+        form.libCombo.SelectedItem = "lib1"
+        form.lstSDS.SelectedItem = "city.sds"
+    End Sub
 
     Private Shared Function Names(items As IEnumerable) As String()
         Return items.Cast(Of Object)().Select(Function(item) item.ToString()).OrderBy(Function(name) name).ToArray()
@@ -90,10 +96,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SwitchingTheLibraryListsItsArchives()
-        Start()
-        form.cmbSDSFolder.SelectedItem = "sds"
-        form.libCombo.SelectedItem = "lib1"
-        form.lstSDS.SelectedItem = "city.sds"
+        StartOnCity()
         form.libCombo.SelectedItem = "lib2"
         Assert.Equal({"menu.sds"}, Names(form.lstSDS.Items))
         Assert.Empty(form.lstexSDS.Items)
@@ -102,24 +105,13 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SelectingAnArchiveListsItsExtractedFolderOnlyWhenThereIsOne()
-        Start()
-        form.cmbSDSFolder.SelectedItem = "sds"
-        form.libCombo.SelectedItem = "lib1"
-        form.lstSDS.SelectedItem = "city.sds"
+        StartOnCity()
         Assert.Equal({"Stream.xml", "tex.dds"}, Names(form.lstexSDS.Items))
         Assert.True(form.pSDS.Enabled AndAlso form.btnOP2.Enabled AndAlso form.delexSDS.Enabled)
         form.lstSDS.SelectedItem = "cars.sds"
         Assert.Empty(form.lstexSDS.Items)
         Assert.False(form.pSDS.Enabled OrElse form.btnOP2.Enabled OrElse form.delexSDS.Enabled)
     End Sub
-
-    Private Function StartOnCity() As Form1
-        Start()
-        form.cmbSDSFolder.SelectedItem = "sds"
-        form.libCombo.SelectedItem = "lib1"
-        form.lstSDS.SelectedItem = "city.sds"
-        Return form
-    End Function
 
     <Fact>
     Public Sub DeleteFolderRemovesTheExtractedArchive()
