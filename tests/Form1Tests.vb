@@ -1,6 +1,3 @@
-Imports SDS_Tool_GUI
-Imports SDS_Tool_GUI.My
-
 ' Each test drives Form1 as the program does, on a small game folder made in a temp folder:
 ' pc\Mafia2.exe, pc\sds\lib1 (city.sds with extracted\city, cars.sds), pc\sds\lib2, pc\sds_mp\mp1
 ' and pc\edit. The archives are zip files, the format of the sdstool.exe stand-in.
