@@ -22,9 +22,10 @@ Module Program
             stream.Save(Path.Combine(target, "Stream.xml"))
         ElseIf args(0) = "c" Then
             Dim folder As String = Path.GetDirectoryName(Path.GetFullPath(source))
+            Dim names As IEnumerable(Of XElement) = XElement.Load(source).<File>
             File.Delete(target)
             Using archive As ZipArchive = ZipFile.Open(target, ZipArchiveMode.Create)
-                For Each name As XElement In XElement.Load(source).<File>
+                For Each name As XElement In names
                     archive.CreateEntryFromFile(Path.Combine(folder, name.Value), name.Value)
                 Next
             End Using
