@@ -97,11 +97,15 @@ Public Class Form1
             lstSDS.Items.Add(Fi.Name)
         Next
         lstexSDS.Items.Clear()
+        btnView.Enabled = False
+        pSDS.Enabled = False
+        btnOP2.Enabled = False
+        delexSDS.Enabled = False
         ' Opening the library folder needs a selected library, so it is enabled only from here.
         btnOP1.Enabled = True
     End Sub
     Private Sub lstSDS_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lstSDS.MouseDoubleClick
-        If (File.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\" & lstSDS.SelectedItem.ToString())) Then
+        If (lstSDS.SelectedItem IsNot Nothing AndAlso File.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\" & lstSDS.SelectedItem.ToString())) Then
             Try
                 exSDS.Enabled = False
                 lblStatus.Text = "Working..."
@@ -120,9 +124,10 @@ Public Class Form1
     Private Sub lstSDS_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstSDS.SelectedIndexChanged
         ' Replace drops every ".sds" in the name. For example, "city.sds" becomes "city", which
         ' names the folder under extracted.
-        currentSDS = Replace(lstSDS.SelectedItem.ToString(), ".sds", "")
+        currentSDS = Replace(lstSDS.SelectedItem?.ToString(), ".sds", "")
         lstexSDS.Items.Clear()
-        If (Directory.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)) Then
+        btnView.Enabled = False
+        If (lstSDS.SelectedItem IsNot Nothing AndAlso Directory.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)) Then
             Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)
             Dim File As IO.FileInfo() = diR.GetFiles("*")
 
@@ -186,6 +191,7 @@ Public Class Form1
         If ((LoadDir = 1) And (lblStatus.Text = "Status: Ready")) Then
             LoadDir = 0
             lstexSDS.Items.Clear()
+            btnView.Enabled = False
             If (Directory.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)) Then
                 Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)
                 Dim File As IO.FileInfo() = diR.GetFiles("*")
@@ -223,6 +229,8 @@ Public Class Form1
             ' This deletes recursively and removes everything extracted for this archive.
             Directory.Delete(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS, True)
             lstexSDS.Items.Clear()
+            btnView.Enabled = False
+            pSDS.Enabled = False
             btnOP2.Enabled = False
             delexSDS.Enabled = False
         End If
@@ -234,8 +242,9 @@ Public Class Form1
     End Sub
     Private Sub lstexSDS_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstexSDS.MouseDoubleClick
         ' The test is ".dds" anywhere in the name, not only the extension.
-        If (lstexSDS.SelectedItem.ToString().Contains(".dds")) Then
+        If (lstexSDS.SelectedItem IsNot Nothing AndAlso lstexSDS.SelectedItem.ToString().Contains(".dds")) Then
             Dim bm As Bitmap = DevIL.DevIL.LoadBitmap(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS & "\" + lstexSDS.SelectedItem)
+            If Form3.PictureBox1.Image IsNot Nothing Then Form3.PictureBox1.Image.Dispose()
             Form3.PictureBox1.Image = bm
             Form3.Show()
         End If
@@ -243,13 +252,14 @@ Public Class Form1
 
     Private Sub btnView_Click(sender As System.Object, e As System.EventArgs) Handles btnView.Click
         Dim bm As Bitmap = DevIL.DevIL.LoadBitmap(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS & "\" + lstexSDS.SelectedItem)
+        If Form3.PictureBox1.Image IsNot Nothing Then Form3.PictureBox1.Image.Dispose()
         Form3.PictureBox1.Image = bm
         Form3.Show()
     End Sub
 
     Private Sub lstexSDS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstexSDS.SelectedIndexChanged
         ' The View button follows the same ".dds" test as a double-click.
-        If (lstexSDS.SelectedItem.ToString().Contains(".dds")) Then
+        If (lstexSDS.SelectedItem IsNot Nothing AndAlso lstexSDS.SelectedItem.ToString().Contains(".dds")) Then
             btnView.Enabled = True
         Else
             btnView.Enabled = False

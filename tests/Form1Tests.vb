@@ -58,6 +58,11 @@ Public Class Form1Tests
         Assert.True(done())
     End Sub
 
+    ' Raises a double-click on the list as the mouse does, at a point below its items.
+    Private Shared Sub DoubleClick(list As ListBox)
+        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New MouseEventArgs(MouseButtons.Left, 2, 10, list.Height - 5, 0)})
+    End Sub
+
     <Fact>
     Public Sub StartWithoutTheGameLeavesTheListsEmpty()
         File.Delete(Path.Combine(root, "pc", "Mafia2.exe"))
@@ -94,10 +99,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub SwitchingTheLibraryListsItsArchives()
         StartOnCity()
+        form.lstexSDS.SelectedItem = "tex.dds"
         form.libCombo.SelectedItem = "lib2"
         Assert.Equal({"menu.sds"}, Names(form.lstSDS.Items))
         Assert.Empty(form.lstexSDS.Items)
         Assert.True(form.btnOP1.Enabled)
+        Assert.False(form.pSDS.Enabled OrElse form.btnOP2.Enabled OrElse form.delexSDS.Enabled OrElse form.btnView.Enabled)
     End Sub
 
     <Fact>
@@ -106,6 +113,11 @@ Public Class Form1Tests
         Assert.Equal({"Stream.xml", "tex.dds"}, Names(form.lstexSDS.Items))
         Assert.True(form.pSDS.Enabled AndAlso form.btnOP2.Enabled AndAlso form.delexSDS.Enabled)
         form.lstSDS.SelectedItem = "cars.sds"
+        Assert.Empty(form.lstexSDS.Items)
+        Assert.False(form.pSDS.Enabled OrElse form.btnOP2.Enabled OrElse form.delexSDS.Enabled)
+        ' Windows raises the change with nothing selected when the list is cleared.
+        form.lstSDS.SelectedItem = "city.sds"
+        form.lstSDS.ClearSelected()
         Assert.Empty(form.lstexSDS.Items)
         Assert.False(form.pSDS.Enabled OrElse form.btnOP2.Enabled OrElse form.delexSDS.Enabled)
     End Sub
@@ -122,6 +134,15 @@ Public Class Form1Tests
     <Fact>
     Public Sub ViewShowsADdsTextureInForm3()
         StartOnCity()
+        DoubleClick(form.lstexSDS)
+        Assert.False(MyProject.Forms.Form3.Visible)
+        form.lstexSDS.SelectedItem = "tex.dds"
+        form.lstexSDS.ClearSelected()
+        Assert.False(form.btnView.Enabled)
+        form.lstexSDS.SelectedItem = "tex.dds"
+        form.lstSDS.SelectedItem = "cars.sds"
+        Assert.False(form.btnView.Enabled)
+        form.lstSDS.SelectedItem = "city.sds"
         form.lstexSDS.SelectedItem = "Stream.xml"
         Assert.False(form.btnView.Enabled)
         form.lstexSDS.SelectedItem = "tex.dds"
@@ -173,7 +194,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ExtractWithNoArchiveSelectedSaysSo()
+    Public Sub ExtractOrDoubleClickWithNoArchiveSelectedSaysSo()
         Start()
         WaitFor(Function() form.exSDS.Enabled)
         Dim message As String = Nothing
@@ -187,6 +208,9 @@ Public Class Form1Tests
                                         Next
                                     End Sub
             form.exSDS.PerformClick()
+            Assert.Equal("You did not select a .sds file!", message)
+            message = Nothing
+            DoubleClick(form.lstSDS)
         End Using
         Assert.Equal("You did not select a .sds file!", message)
     End Sub
