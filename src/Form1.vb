@@ -74,7 +74,6 @@ Public Class Form1
     End Sub
     Public Sub LoadStuff()
         Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder)
-        Dim diR2 As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\")
         libCombo.Items.Clear()
         Dim diarr As DirectoryInfo() = diR.GetDirectories()
         Dim dri As DirectoryInfo
