@@ -89,10 +89,10 @@ Public Class Form1
     End Sub
     Private Sub libCombo_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles libCombo.SelectedIndexChanged
         Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString())
-        Dim File As IO.FileInfo() = diR.GetFiles("*.sds")
+        Dim Files As IO.FileInfo() = diR.GetFiles("*.sds")
         Dim Fi As IO.FileInfo
         lstSDS.Items.Clear()
-        For Each Fi In File
+        For Each Fi In Files
             lstSDS.Items.Add(Fi.Name)
         Next
         lstexSDS.Items.Clear()
@@ -128,7 +128,7 @@ Public Class Form1
         btnView.Enabled = False
         If (lstSDS.SelectedItem IsNot Nothing AndAlso Directory.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)) Then
             Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)
-            Dim File As IO.FileInfo() = diR.GetFiles("*")
+            Dim Files As IO.FileInfo() = diR.GetFiles("*")
 
             ' Repacking, opening and deleting are enabled only when an extracted folder exists for
             ' this archive.
@@ -136,7 +136,7 @@ Public Class Form1
             btnOP2.Enabled = True
             delexSDS.Enabled = True
             Dim Fi As IO.FileInfo
-            For Each Fi In File
+            For Each Fi In Files
                 lstexSDS.Items.Add(Fi.Name)
             Next
         Else
@@ -193,14 +193,14 @@ Public Class Form1
             btnView.Enabled = False
             If (Directory.Exists(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)) Then
                 Dim diR As New IO.DirectoryInfo(My.Settings.MafiaDir & "\pc\" & SelectedFolder & "\" & libCombo.SelectedItem.ToString() & "\extracted\" & currentSDS)
-                Dim File As IO.FileInfo() = diR.GetFiles("*")
+                Dim Files As IO.FileInfo() = diR.GetFiles("*")
 
 
                 pSDS.Enabled = True
                 btnOP2.Enabled = True
                 delexSDS.Enabled = True
                 Dim Fi As IO.FileInfo
-                For Each Fi In File
+                For Each Fi In Files
                     lstexSDS.Items.Add(Fi.Name)
                 Next
             Else
